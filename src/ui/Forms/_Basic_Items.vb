@@ -613,9 +613,13 @@ Namespace ui.Forms
       ' Control.ModifierKeys reads the live keyboard state rather than iKeyEvent.Modifiers.
       ' Controls.Count serves as the page count, and Mod wraps from the last page to the first:
       ' with three pages at index 2, (2 + 1) Mod 3 gives 0. The page changes before ShowObjectInfo
-      ' below is called.
+      ' below is called. Marking the key handled keeps the framework's own Ctrl+Tab handling from
+      ' moving a second page.
       If (ModifierKeys And Keys.Control) = Keys.Control AndAlso _
-          iKeyEvent.KeyCode = Keys.Tab Then Me.SelectedIndex = (Me.SelectedIndex + 1) Mod Me.Controls.Count
+          iKeyEvent.KeyCode = Keys.Tab Then
+        Me.SelectedIndex = (Me.SelectedIndex + 1) Mod Me.Controls.Count
+        iKeyEvent.Handled = True
+      End If
 
       navigator.ObjectInformator.ShowObjectInfo(Me, iKeyEvent, mID)
     End Sub
