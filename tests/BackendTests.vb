@@ -8,10 +8,6 @@ Imports Xunit
 
 Public Class BackendTests
 
-  Private Shared Function Connect(ByVal iServerVersion As String) As SAPConnection
-    Return New SAPConnection With {.ServerVersion = iServerVersion, .BWLanguage = "en", .BWSystem = "DEFAULT"}
-  End Function
-
   <Fact>
   Public Sub WithoutConnectionTheReleaseIsSP15()
     CommunicationFactory.SAPConnection = Nothing

@@ -139,6 +139,13 @@ Public Class WADDirectories
         End Get
     End Property
 
+    ''' <summary>
+    ''' The first use of the class registers the URNs.
+    ''' </summary>
+    Shared Sub New()
+        SetBaseURNs()
+    End Sub
+
     Private Shared Sub SetBaseURNs()
         Dim strAppDir As String
 
