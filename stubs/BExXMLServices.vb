@@ -19,13 +19,11 @@ Namespace common.BExXMLServices
 
   Public Class BINamespaceManager
 
-    Public Const TwNamespaceURI As String = "urn:bexwad:tw"
-
     Public Shared ReadOnly xmlnsmgr As XmlNamespaceManager = CreateManager()
 
     Private Shared Function CreateManager() As XmlNamespaceManager
       Dim manager As New XmlNamespaceManager(New NameTable())
-      manager.AddNamespace("tw", TwNamespaceURI)
+      manager.AddNamespace("tw", "urn:bexwad:tw")
       Return manager
     End Function
 

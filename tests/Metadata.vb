@@ -14,11 +14,12 @@ Friend Module Metadata
     End Get
   End Property
 
-  Public ReadOnly Property LangDir() As String
-    Get
-      Return Path.Combine(Dir, "DEFAULT", "WADMD", "V1", "EN") & Path.DirectorySeparatorChar
-    End Get
-  End Property
+  ''' <summary>
+  ''' The language folder below a metadata root, with no connection.
+  ''' </summary>
+  Public Function LangDir(ByVal iRoot As String) As String
+    Return Path.Combine(iRoot, "DEFAULT", "WADMD", "V1", "EN") & Path.DirectorySeparatorChar
+  End Function
 
   ''' <summary>
   ''' Registers the shipped tree with no connection, as the tests start from.

@@ -12,8 +12,8 @@ Public Class ResourcesTests
   <Fact>
   Public Sub PathPropertiesResolveUnderTheLanguageFolder()
     UseShipped()
-    Assert.Equal(LangDir & Path.Combine("CONFIG", "tagfile.xml"), Resources.TagListFile.FullTagListFileName)
-    Assert.Equal(LangDir & Path.Combine("MDITEM", "P", "DIALOGPATH.xml"), BExFileServices.ResolveFilename(Resources.DialogPath("P")))
+    Assert.Equal(LangDir(Dir) & Path.Combine("CONFIG", "tagfile.xml"), Resources.TagListFile.FullTagListFileName)
+    Assert.Equal(LangDir(Dir) & Path.Combine("MDITEM", "P", "DIALOGPATH.xml"), BExFileServices.ResolveFilename(Resources.DialogPath("P")))
   End Sub
 
   Private Shared Sub LayoutNodesJob()

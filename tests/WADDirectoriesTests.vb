@@ -12,7 +12,7 @@ Public Class WADDirectoriesTests
     Try
       CommunicationFactory.SAPConnection = Nothing
       WADDirectories.SetMetadataURN(temp)
-      Dim lang As String = Path.Combine(temp, "DEFAULT", "WADMD", "V1", "EN") & Path.DirectorySeparatorChar
+      Dim lang As String = LangDir(temp)
       Assert.Equal(lang, BExFileServices.ResolveFilename(WADDirectories.WADMDLANG))
       Assert.True(WADDirectories.isDefaultSystem)
       Assert.Equal(lang & "a.xml", BExFileServices.ResolveFilename(WADDirectories.WADMDLANGToURN("a.xml")))
@@ -51,7 +51,7 @@ Public Class WADDirectoriesTests
     Dim temp As String = NewTempDir()
     Try
       Environment.SetEnvironmentVariable("BEXWAD_METADATADIR", temp)
-      Assert.Equal(Path.Combine(temp, "DEFAULT", "WADMD", "V1", "EN") & Path.DirectorySeparatorChar,
+      Assert.Equal(LangDir(temp),
                    InNewDomain(AddressOf FirstUseJob, Nothing))
 
       Environment.SetEnvironmentVariable("BEXWAD_METADATADIR", temp & "missing")

@@ -14,13 +14,13 @@ Public Class WADImagesTests
   <Fact>
   Public Sub PreviewIsTheBackgroundFromSP8AndThePreviewBelow()
     UseShipped()
-    Assert.Equal(ItemFile(LangDir, "TEXT_ITEM", "_BG.gif"), WADImages.WADMDItemPreviewPath("TEXT_ITEM"))
-    Assert.Equal(ItemFile(LangDir, "TEXT_ITEM", "_BG.gif"), WADImages.WADMDItemInitialPreviewPath("TEXT_ITEM"))
+    Assert.Equal(ItemFile(LangDir(Dir), "TEXT_ITEM", "_BG.gif"), WADImages.WADMDItemPreviewPath("TEXT_ITEM"))
+    Assert.Equal(ItemFile(LangDir(Dir), "TEXT_ITEM", "_BG.gif"), WADImages.WADMDItemInitialPreviewPath("TEXT_ITEM"))
     Assert.True(File.Exists(WADImages.WADMDItemPreviewPath("TEXT_ITEM")))
     Try
       CommunicationFactory.SAPConnection = Connect("70007/abcd")
-      Assert.Equal(ItemFile(LangDir, "TEXT_ITEM", "_PREV.gif"), WADImages.WADMDItemPreviewPath("TEXT_ITEM"))
-      Assert.Equal(ItemFile(LangDir, "TEXT_ITEM", "_PREV.gif"), WADImages.WADMDItemInitialPreviewPath("TEXT_ITEM"))
+      Assert.Equal(ItemFile(LangDir(Dir), "TEXT_ITEM", "_PREV.gif"), WADImages.WADMDItemPreviewPath("TEXT_ITEM"))
+      Assert.Equal(ItemFile(LangDir(Dir), "TEXT_ITEM", "_PREV.gif"), WADImages.WADMDItemInitialPreviewPath("TEXT_ITEM"))
     Finally
       UseShipped()
     End Try
@@ -42,7 +42,7 @@ Public Class WADImagesTests
   <Fact>
   Public Sub MissingAndBrokenIconsFallBackAndStayFailed()
     Dim temp As String = NewTempDir()
-    Dim langTemp As String = Path.Combine(temp, "DEFAULT", "WADMD", "V1", "EN") & Path.DirectorySeparatorChar
+    Dim langTemp As String = LangDir(temp)
     Dim missing As String = "MISSING_" & Guid.NewGuid().ToString("N")
     Dim broken As String = "BROKEN_" & Guid.NewGuid().ToString("N")
     Try
@@ -56,7 +56,7 @@ Public Class WADImagesTests
 
       For Each type As String In New String() {missing, broken}
         Directory.CreateDirectory(Path.GetDirectoryName(ItemFile(langTemp, type, "_icon.gif")))
-        File.Copy(ItemFile(LangDir, "TEXT_ITEM", "_icon.gif"), ItemFile(langTemp, type, "_icon.gif"), True)
+        File.Copy(ItemFile(LangDir(Dir), "TEXT_ITEM", "_icon.gif"), ItemFile(langTemp, type, "_icon.gif"), True)
         Assert.Equal(WADImages.Icon_urn_Unknown, WADImages.WADMDIconURN(type))
       Next
     Finally
