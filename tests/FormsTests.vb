@@ -54,7 +54,8 @@ Public Class FormsTests
   End Sub
 
   ''' <summary>
-  ''' Real keys under the X display: xdotool focuses the window and types Ctrl+Tab.
+  ''' Real keys under the X display: xdotool focuses the window and types the keys. An exception
+  ''' in a key handler is collected instead of reaching the framework's error dialog.
   ''' </summary>
   <Fact>
   Public Sub CtrlTabMovesOnePageAndWraps()
@@ -63,20 +64,32 @@ Public Class FormsTests
     For page As Integer = 0 To 2
       tabs.TabPages.Add(New Forms.TabPage With {.Text = "Page " & page})
     Next
+    Dim empty As New Forms.TabControl With {.Left = 250}
     window.Controls.Add(tabs)
+    window.Controls.Add(empty)
+    Dim failures As New List(Of Exception)
+    Dim collect As New Threading.ThreadExceptionEventHandler(Sub(sender, e) failures.Add(e.Exception))
+    AddHandler Application.ThreadException, collect
     Try
       window.Show()
       tabs.SelectedIndex = 1
       tabs.Focus()
       Pump(300)
       Dim seen As New List(Of Integer)
-      For press As Integer = 1 To 2
-        Process.Start("xdotool", "windowfocus --sync " & window.Handle.ToInt64() & " key ctrl+Tab").WaitForExit()
+      For Each press As String In New String() {"ctrl+Tab", "ctrl+Tab", "ctrl+shift+Tab"}
+        Process.Start("xdotool", "windowfocus --sync " & window.Handle.ToInt64() & " key " & press).WaitForExit()
         Pump(300)
         seen.Add(tabs.SelectedIndex)
       Next
-      Assert.Equal(New Integer() {2, 0}, seen)
+      Assert.Equal(New Integer() {2, 0, 2}, seen)
+
+      empty.Focus()
+      Process.Start("xdotool", "windowfocus --sync " & window.Handle.ToInt64() & " key ctrl+Tab").WaitForExit()
+      Pump(300)
+      ' Mono's own TabControl also divides by zero here; only the wrapper's handler is checked.
+      Assert.DoesNotContain(failures, Function(f) f.TargetSite.DeclaringType Is GetType(Forms.TabControl))
     Finally
+      RemoveHandler Application.ThreadException, collect
       window.Close()
     End Try
   End Sub

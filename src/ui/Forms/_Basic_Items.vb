@@ -614,8 +614,10 @@ Namespace ui.Forms
       ' Controls.Count serves as the page count, and Mod wraps from the last page to the first:
       ' with three pages at index 2, (2 + 1) Mod 3 gives 0. The page changes before ShowObjectInfo
       ' below is called. Marking the key handled keeps the framework's own Ctrl+Tab handling from
-      ' moving a second page.
-      If (ModifierKeys And Keys.Control) = Keys.Control AndAlso _
+      ' moving a second page; a key the framework has already handled, Ctrl+Shift+Tab (the
+      ' framework's backward cycling) and a control with no pages are left alone.
+      If Not iKeyEvent.Handled AndAlso Me.Controls.Count > 0 AndAlso _
+          (ModifierKeys And (Keys.Control Or Keys.Shift)) = Keys.Control AndAlso _
           iKeyEvent.KeyCode = Keys.Tab Then
         Me.SelectedIndex = (Me.SelectedIndex + 1) Mod Me.Controls.Count
         iKeyEvent.Handled = True
