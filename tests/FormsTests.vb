@@ -19,6 +19,14 @@ Public Class FormsTests
     End While
   End Sub
 
+  ''' <summary>
+  ''' Types the keys into the window through xdotool, then lets the window handle them.
+  ''' </summary>
+  Private Shared Sub Press(ByVal iWindow As Form, ByVal iKeys As String)
+    Process.Start("xdotool", "windowfocus --sync " & iWindow.Handle.ToInt64() & " key " & iKeys).WaitForExit()
+    Pump(300)
+  End Sub
+
   <Fact>
   Public Sub PressesReachTheNavigator()
     Dim box As New Forms.TextBox With {.Name = "box"}
@@ -76,16 +84,14 @@ Public Class FormsTests
       tabs.Focus()
       Pump(300)
       Dim seen As New List(Of Integer)
-      For Each press As String In New String() {"ctrl+Tab", "ctrl+Tab", "ctrl+shift+Tab"}
-        Process.Start("xdotool", "windowfocus --sync " & window.Handle.ToInt64() & " key " & press).WaitForExit()
-        Pump(300)
+      For Each typed As String In New String() {"ctrl+Tab", "ctrl+Tab", "ctrl+shift+Tab"}
+        Press(window, typed)
         seen.Add(tabs.SelectedIndex)
       Next
       Assert.Equal(New Integer() {2, 0, 2}, seen)
 
       empty.Focus()
-      Process.Start("xdotool", "windowfocus --sync " & window.Handle.ToInt64() & " key ctrl+Tab").WaitForExit()
-      Pump(300)
+      Press(window, "ctrl+Tab")
       ' Mono's own TabControl also divides by zero here; only the wrapper's handler is checked.
       Assert.DoesNotContain(failures, Function(f) f.TargetSite.DeclaringType Is GetType(Forms.TabControl))
     Finally
