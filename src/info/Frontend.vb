@@ -9,17 +9,14 @@ Namespace info
       ' GetEntryAssembly returns Nothing when the process was started from unmanaged code, leaving
       ' no executable whose version could be read.
       Dim thisAssembly As [Assembly] = Assembly.GetEntryAssembly()
-      Dim thisFileVersionInfo As System.Diagnostics.FileVersionInfo = Nothing
 
       If thisAssembly IsNot Nothing Then
-        thisFileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(thisAssembly.Location)
+        Return System.Diagnostics.FileVersionInfo.GetVersionInfo(thisAssembly.Location).FilePrivatePart
       Else
         ' Log trace on invalid assembly
-        Global.com.sap.bi.et.common.appl.Log.Trace.Fail("Assembly is Nothing. Not an option.", "")
+        Log.Trace.Fail("Assembly is Nothing. Not an option.", "")
         Return -1
       End If
-
-      Return thisFileVersionInfo.FilePrivatePart
 
     End Function
 
@@ -33,12 +30,11 @@ Namespace info
       Get
         ' With no connection, this returns 70015 without reading a server. isMinimumSP8 through
         ' isMinimumSP15 then report True and isMinimumSP16 reports False.
-        If Global.com.sap.bi.et.Communication.CommunicationFactory.Connected = False Then Return 70015
+        If Communication.CommunicationFactory.Connected = False Then Return 70015
 
-        Dim ServerVersionString As String = Global.com.sap.bi.et.Communication.CommunicationFactory.SAPConnection.ServerVersion
+        Dim ServerVersionString As String = Communication.CommunicationFactory.SAPConnection.ServerVersion
 
-        Dim FormatSeparator() As Char = {"/"c}
-        Dim VersionArray() As String = ServerVersionString.Split(FormatSeparator)
+        Dim VersionArray() As String = ServerVersionString.Split("/"c)
 
         ' The expected shape is ten characters: five before a single slash and four after, for
         ' example 12345/abcd.
