@@ -339,7 +339,7 @@ Public Class Resources
         Get
             ' This requires a loaded metadata file. If the load failed, DocumentElement is Nothing
             ' and this line throws.
-            Return CType(MDXDOC, XmlDocument).DocumentElement.FirstChild
+            Return MDXDOC.DocumentElement.FirstChild
         End Get
     End Property
 
@@ -453,7 +453,6 @@ Public Class Resources
         Shared Sub New()
             sXDocN = New BExXMLDoc
             Try
-                sXDocN = New BExXMLDoc
                 sXDocN.LoadFile(Resources.MDFile)
                 smXMLDocInitialized = True
             Catch exc As Exception
@@ -649,6 +648,6 @@ Public Class Resources
     ''' </remarks>
     Private Const InitialErrorPane As String = "transform\rules\Template2ErrorItemTree\Temp\GLOBALOUTPUT.html"
 
-    Private Shared smXMLDocRSWADMDNEWFILE As com.sap.bi.et.common.BExXMLServices.BExXMLDoc
+    Private Shared smXMLDocRSWADMDNEWFILE As BExXMLDoc
 End Class
 End Namespace
