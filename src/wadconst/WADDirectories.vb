@@ -27,7 +27,7 @@ Public Class WADDirectories
     ''' <summary>
     ''' Set only by SetMetadataURN. It is "DEFAULT" when that ran without a connection.
     ''' </summary>
-    Private Shared cBWSystemId As String
+    Private Shared sBWSystemId As String
 
     ''' <summary>
     ''' WAD version and language, NOT user specific
@@ -188,23 +188,23 @@ Public Class WADDirectories
         Log.Push("WAD Root Dir Forced Set to  " & ifnDir)
 
         If Communication.CommunicationFactory.Connected Then
-            cBWSystemId = Communication.CommunicationFactory.SAPConnection.BWSystem
+            sBWSystemId = Communication.CommunicationFactory.SAPConnection.BWSystem
         Else
-            cBWSystemId = "DEFAULT"
+            sBWSystemId = "DEFAULT"
         End If
 
-        Log.Push("WAD Root Server dir determined as: " & ifnDir & cBWSystemId & "\")
+        Log.Push("WAD Root Server dir determined as: " & ifnDir & sBWSystemId & "\")
 
         ' The base URN must be registered first, because WADMDLANG and WADMDLANGMIME start with it
         ' and are resolved on the next two lines.
-        SetBExURNSafe(cWADFIXSERVERBASEURN, ifnDir & cBWSystemId & "\")
+        SetBExURNSafe(cWADFIXSERVERBASEURN, ifnDir & sBWSystemId & "\")
         SetBExURNSafe(s_WADMDLANGURN, BExFileServices.ResolveFilename(WADMDLANG))
         SetBExURNSafe(s_WADMDLANGMIMEURN, BExFileServices.ResolveFilename(WADMDLANGMIME))
     End Sub
 
     Public Shared ReadOnly Property isDefaultSystem() As Boolean
         Get
-            Return cBWSystemId = "DEFAULT"
+            Return sBWSystemId = "DEFAULT"
         End Get
     End Property
 
